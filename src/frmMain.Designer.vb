@@ -135,6 +135,7 @@ Partial Class frmMain
 		Me.Controls.Add(Me.txtInput)
 		Me.Controls.Add(Me.Label1)
 		Me.Controls.Add(Me.tbMain)
+		Me.ClientSize = New System.Drawing.Size(240, 268)
 		Me.Menu = Me.mnuMain
 		Me.Text = "PocketPDF"
 	End Sub

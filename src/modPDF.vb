@@ -9,7 +9,7 @@ Module modPDF
     Public subject As String '  As String
     Public Title As String '  As String
 
-	Public InputFile As String '  As String
+	Public InputFile As String = "" '  As String
     Public outputFile As String ' As String
 
 	Dim wtr As System.IO.TextWriter
@@ -45,13 +45,14 @@ Module modPDF
     Dim pageObj() As Integer '  As Integer
 
     Public Sub ConvertToPDF()
-		' AppendText adds to an existing file, so the old one is deleted first; byte offsets in
-		' the xref table are counted from zero.
+		' The writer appends to an existing file, so the old one is deleted first; byte offsets in
+		' the xref table are counted from zero. Code page 1252 writes one byte a character, as the
+		' font's WinAnsiEncoding reads it.
 		If System.IO.File.Exists(outputFile) Then
 			System.IO.File.Delete(outputFile)
 		End If
 
-		wtr = System.IO.File.AppendText(outputFile)
+		wtr = New System.IO.StreamWriter(outputFile, True, System.Text.Encoding.GetEncoding(1252))
 
 		'init values
 		initFont(theFont, theFontSize, 0, 8.5, 11)
@@ -107,8 +108,8 @@ Module modPDF
 
 	Private Sub writepdf(ByVal stre As String)
 		Try
-			position = position + Len(stre)
 			stre = stre & Chr(13)
+			position = position + Len(stre)
 			wtr.Write(stre)
 			wtr.Flush()
 		Catch ex As Exception
@@ -132,7 +133,7 @@ Module modPDF
 		Dim theDate As String
 		Try
 			' Document information
-			theDate = "D:" & Year(Now()) & Month(Now()) & Day(Now()) & Hour(Now()) & Minute(Now()) & Second(Now())
+			theDate = "D:" & Format(Now(), "yyyyMMddHHmmss")
 			obj = obj + 1
 			' Keeps one spare slot, so StartPage can store the contents object's offset without
 			' another ReDim.
@@ -374,6 +375,7 @@ Module modPDF
 
 			' xref
 			startxref = position
+			writepdf("xref")
 			writepdf("0 " & obj + 1)
 			' This line is 19 characters plus Chr(13), which is the 20-byte xref entry size. The
 			' entries below match it.
