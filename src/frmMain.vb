@@ -43,8 +43,11 @@ Partial Public Class frmMain
 	End Sub
 
     Private Sub btnGenerate_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnGenerate.Click
-        ' Nothing is generated until an input file is chosen.
-        If InputFile.Trim = "" Then Exit Sub
+        ' Nothing is generated until an input file that exists is chosen or typed.
+        InputFile = Me.txtInput.Text
+        If Not System.IO.File.Exists(InputFile) Then Exit Sub
+        outputFile = Mid(InputFile, 1, Len(InputFile) - 3) & "pdf"
+        Me.lblOutput.Text = outputFile
 
         author = Me.txtAuthor.Text.Trim
         creator = "PocketPDF " & AppVer
@@ -53,8 +56,9 @@ Partial Public Class frmMain
         Title = Me.txtTitle.Text.Trim
         theFont = Me.cmbFont.Text
         ' Val reads only leading digits and gives 0 for non-numeric text, so "12pt" becomes 12 and
-        ' "abc" becomes 0.
+        ' "abc" becomes 0, which generates nothing.
         theFontSize = CInt(Val(Me.cmbFontSize.Text))
+        If theFontSize <= 0 Then Exit Sub
 
         ConvertToPDF()
 

@@ -142,13 +142,13 @@ Module modPDF
 			info = obj
 			writepdf(obj & " 0 obj")
 			writepdf("<<")
-			writepdf("/Author (" & author & ")")
+			writepdf("/Author (" & EscapeText(author) & ")")
 			writepdf("/CreationDate (" & theDate & ")")
 			writepdf("/Creator (" & creator & ")")
 			writepdf("/Producer (" & creator & ")")
-			writepdf("/Title (" & Title & ")")
-			writepdf("/Subject (" & subject & ")")
-			writepdf("/Keywords (" & keywords & ")")
+			writepdf("/Title (" & EscapeText(Title) & ")")
+			writepdf("/Subject (" & EscapeText(subject) & ")")
+			writepdf("/Keywords (" & EscapeText(keywords) & ")")
 			writepdf(">>")
 			writepdf("endobj")
 			' Object numbers are fixed here: info 1, root 2, pages 3, font 4, encoding 5,
@@ -228,7 +228,7 @@ Module modPDF
 						endpage(CLng(obstart))
 						obstart = StartPage()
 					End If
-					curline = ReplaceText(ReplaceText(curline, "(", "\("), ")", "\)")
+					curline = EscapeText(curline)
 					curline = Trim(curline)
 					If Len(curline) > linelen Then ' Word wrap
 						While Len(curline) > linelen
@@ -256,7 +256,7 @@ Module modPDF
 						End While
 						lineno = lineno + 1
 						writepdf("T* (" & curline & Chr(13) & Chr(10) & ") Tj")
-					ElseIf curline.Trim <> "" Then
+					Else
 						writepdf("T* (" & curline & Chr(13) & Chr(10) & ") Tj")
 					End If
 				End If
@@ -304,6 +304,9 @@ Module modPDF
 			writepdf("/Length " & obj + 1 & " 0 R")
 			writepdf(">>")
 			writepdf("stream")
+			' The keyword's line must end in CR LF, so LF follows the CR that writepdf wrote.
+			wtr.Write(Chr(10))
+			position = position + 1
 			Dim pageStart As Long
 			' The stream length is counted from here, after the "stream" line, up to the point
 			' just before "endstream".
@@ -408,6 +411,11 @@ Module modPDF
 		functionReturnValue = f
 		Return functionReturnValue
 
+	End Function
+
+	' Escapes the backslash, then the parentheses, so that they stay text in a PDF string.
+	Private Function EscapeText(ByVal Text As String) As String
+		Return ReplaceText(ReplaceText(ReplaceText(Text, "\", "\\"), "(", "\("), ")", "\)")
 	End Function
 
 End Module

@@ -28,12 +28,15 @@ Public Class PdfTests
 	<Fact>
 	Public Sub Generate_WritesAPdfThatReadersNeedNotRepair()
 		Dim chosen As String = Path.Combine(FormTests.NewFolder(), "notes.txt")
-		File.WriteAllText(chosen, "Café naïve (x)" & vbLf & "Second line" & vbLf)
+		File.WriteAllText(chosen, "Café naïve (x) C:\new" & vbLf & "Second line" & vbLf)
 		Dim said As String = Nothing
 		Using f As New frmMain
 			f.Show()
-			InputFile = chosen
-			outputFile = Path.ChangeExtension(chosen, "pdf")
+			f.txtInput.Text = chosen
+			f.cmbFontSize.Text = "abc"
+			f.btnGenerate.PerformClick()
+			Assert.False(File.Exists(Path.ChangeExtension(chosen, "pdf")))
+			f.cmbFontSize.Text = "10"
 			f.txtTitle.Text = "My Title"
 			f.cmbFont.SelectedIndex = 2
 			FormTests.WhenShown(Sub(d)
@@ -51,11 +54,11 @@ Public Class PdfTests
 		For i As Integer = 0 To entries.Count - 1
 			Assert.StartsWith((i + 1) & " 0 obj" & vbCr, pdf.Substring(CInt(entries(i).Groups(1).Value)))
 		Next
-		For Each m As Match In Regex.Matches(pdf, "/Length (\d+) 0 R\r>>\rstream\r")
+		For Each m As Match In Regex.Matches(pdf, "/Length (\d+) 0 R\r>>\rstream\r\n")
 			Dim length As String = Regex.Match(pdf, "\r" & m.Groups(1).Value & " 0 obj\r(\d+)\r").Groups(1).Value
 			Assert.Equal(CInt(length), pdf.IndexOf("endstream", m.Index) - (m.Index + m.Length))
 		Next
-		Assert.Equal({"Caf" & ChrW(233) & " na" & ChrW(239) & "ve \(x\)", "Second line"}, Texts(pdf))
+		Assert.Equal({"Caf" & ChrW(233) & " na" & ChrW(239) & "ve \(x\) C:\\new", "Second line"}, Texts(pdf))
 		Assert.Matches("/CreationDate \(D:\d{14}\)", pdf)
 		Assert.Contains("/Title (My Title)", pdf)
 		Assert.Contains("/BaseFont /Times-Roman", pdf)
