@@ -9,7 +9,7 @@ Module modPDF
     Public subject As String '  As String
     Public Title As String '  As String
 
-	Public InputFile As String = "" '  As String
+	Public InputFile As String '  As String
     Public outputFile As String ' As String
 
 	Dim wtr As System.IO.TextWriter
