@@ -122,8 +122,7 @@ Module modPDF
 		' This function writes the file header.
 		writepdf("%PDF-1.2")
 		'this is the comment to be binary, though it should be modified
-		Dim tempVar As String = "%" & Chr(226) & Chr(227) & Chr(207) & Chr(211)
-		writepdf(tempVar)
+		writepdf("%" & Chr(226) & Chr(227) & Chr(207) & Chr(211))
 
 	End Sub
 
@@ -405,11 +404,7 @@ Module modPDF
 	End Sub
 
 	Public Function ReplaceText(ByVal Text As String, ByVal TextToReplace As String, ByVal NewText As String) As String
-		Dim functionReturnValue As String
-		Dim f As String
-		f = Replace(Text, TextToReplace, NewText, 1, -1, CompareMethod.Binary)
-		functionReturnValue = f
-		Return functionReturnValue
+		Return Replace(Text, TextToReplace, NewText, 1, -1, CompareMethod.Binary)
 
 	End Function
 
