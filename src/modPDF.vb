@@ -108,7 +108,7 @@ Module modPDF
 
 	Private Sub writepdf(ByVal stre As String)
 		Try
-			stre = stre & Chr(13)
+			stre = stre & vbCr
 			position = position + Len(stre)
 			wtr.Write(stre)
 			wtr.Flush()
@@ -218,7 +218,7 @@ Module modPDF
 				curline = srInputFile.ReadLine
 				lineno = lineno + 1
 				If Not curline Is Nothing Then
-					If lineno >= lines Or InStr(curline, Chr(12)) > 0 Then
+					If lineno >= lines Or InStr(curline, vbFormFeed) > 0 Then
 						' Moves the text matrix to the footer position, prints the page number,
 						' and closes the page before the current line is written.
 						writepdf("1 0 0 1 " & npagex & " " & npagey & " Tm")
@@ -237,15 +237,15 @@ Module modPDF
 							' half the line. If none is found the line is cut hard at linelen. The
 							' break character stays on the line being written.
 							For inp = lineCounter To lineCounter \ 2 Step -1
-								If InStr("*&^%$#,. ;<=>[])}!" & Chr(34), Mid(line, inp, 1)) Then
+								If InStr("*&^%$#,. ;<=>[])}!" & ControlChars.Quote, Mid(line, inp, 1)) Then
 									line = Left(line, inp)
 									Exit For
 								End If
 							Next
 							curline = Mid(curline, Len(line) + 1)
-							writepdf("T* (" & line & Chr(13) & Chr(10) & ") Tj")
+							writepdf("T* (" & line & vbCrLf & ") Tj")
 							lineno = lineno + 1
-							If lineno >= lines Or InStr(curline, Chr(12)) > 0 Then
+							If lineno >= lines Or InStr(curline, vbFormFeed) > 0 Then
 								writepdf("1 0 0 1 " & npagex & " " & npagey & " Tm")
 								writepdf("(" & pageno & ") Tj")
 								writepdf("/F1 " & pointsize & " Tf")
@@ -254,9 +254,9 @@ Module modPDF
 							End If
 						End While
 						lineno = lineno + 1
-						writepdf("T* (" & curline & Chr(13) & Chr(10) & ") Tj")
+						writepdf("T* (" & curline & vbCrLf & ") Tj")
 					Else
-						writepdf("T* (" & curline & Chr(13) & Chr(10) & ") Tj")
+						writepdf("T* (" & curline & vbCrLf & ") Tj")
 					End If
 				End If
 			End While
@@ -304,7 +304,7 @@ Module modPDF
 			writepdf(">>")
 			writepdf("stream")
 			' The keyword's line must end in CR LF, so LF follows the CR that writepdf wrote.
-			wtr.Write(Chr(10))
+			wtr.Write(vbLf)
 			position = position + 1
 			Dim pageStart As Long
 			' The stream length is counted from here, after the "stream" line, up to the point
@@ -379,7 +379,7 @@ Module modPDF
 			startxref = position
 			writepdf("xref")
 			writepdf("0 " & obj + 1)
-			' This line is 19 characters plus Chr(13), which is the 20-byte xref entry size. The
+			' This line is 19 characters plus vbCr, which is the 20-byte xref entry size. The
 			' entries below match it.
 			writepdf("0000000000 65535 f ")
 			For i = 1 To obj
