@@ -106,11 +106,11 @@ Module modPDF
 
 	End Sub
 
-	Private Sub writepdf(ByVal stre As String)
+	Private Sub writepdf(ByVal text As String)
 		Try
-			stre = stre & vbCr
-			position = position + Len(stre)
-			wtr.Write(stre)
+			text = text & vbCr
+			position = position + Len(text)
+			wtr.Write(text)
 			wtr.Flush()
 		Catch ex As Exception
 			MsgBox(Err.Number & ": " & Err.Description, MsgBoxStyle.OKOnly + MsgBoxStyle.Exclamation, "Error Writing PDF")
@@ -203,8 +203,8 @@ Module modPDF
 		' writing it to the PDF document.
 		Dim curline As String
 		Dim obstart As String
-		Dim inp As Integer
-		Dim lineCounter As Integer
+		Dim breakAt As Integer
+		Dim lineLength As Integer
 		Dim srInputFile As System.IO.StreamReader
 		Dim line As String
 		Try
@@ -232,13 +232,13 @@ Module modPDF
 					If Len(curline) > linelen Then ' Word wrap
 						While Len(curline) > linelen
 							line = Left(curline, linelen)
-							lineCounter = Len(line)
+							lineLength = Len(line)
 							' Looks back from the end for a break character, but no further than
 							' half the line. If none is found the line is cut hard at linelen. The
 							' break character stays on the line being written.
-							For inp = lineCounter To lineCounter \ 2 Step -1
-								If InStr("*&^%$#,. ;<=>[])}!" & ControlChars.Quote, Mid(line, inp, 1)) Then
-									line = Left(line, inp)
+							For breakAt = lineLength To lineLength \ 2 Step -1
+								If InStr("*&^%$#,. ;<=>[])}!" & ControlChars.Quote, Mid(line, breakAt, 1)) Then
+									line = Left(line, breakAt)
 									Exit For
 								End If
 							Next
