@@ -254,10 +254,8 @@ Module modPDF
 							End If
 						End While
 						lineno = lineno + 1
-						writepdf("T* (" & curline & vbCrLf & ") Tj")
-					Else
-						writepdf("T* (" & curline & vbCrLf & ") Tj")
 					End If
+					writepdf("T* (" & curline & vbCrLf & ") Tj")
 				End If
 			End While
             srInputFile.Close()
